@@ -503,10 +503,10 @@ Public Class frmMain
         cDialogOpenDatabase.Title = "Open Home Run Database"
         cDialogOpenDatabase.Filter = "Text Files(*.txt)|*.txt"
         cDialogOpenDatabase.ShowDialog()
-        ' opendir keeps the trailing backslash. For C:\logs\3hrdatabase.txt, opendir is C:\logs\
+        ' opendir keeps the trailing separator. For C:\logs\3hrdatabase.txt, opendir is C:\logs\
         ' and hrdatabase is 3hrdatabase.txt.
-        opendir = Mid(cDialogOpenDatabase.FileName, 1, cDialogOpenDatabase.FileName.LastIndexOf("\") + 1)
-        hrdatabase = Mid(cDialogOpenDatabase.FileName, cDialogOpenDatabase.FileName.LastIndexOf("\") + 2, Len(cDialogOpenDatabase.FileName) - Len(opendir))
+        opendir = Mid(cDialogOpenDatabase.FileName, 1, cDialogOpenDatabase.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
+        hrdatabase = Mid(cDialogOpenDatabase.FileName, cDialogOpenDatabase.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2, Len(cDialogOpenDatabase.FileName) - Len(opendir))
 
         cmdReports.Enabled = True
         If cmdUpdate.Enabled Then cmdUpdate.Enabled = False
