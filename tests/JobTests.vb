@@ -2,15 +2,7 @@ Imports System.IO
 
 ''' <summary>One test a job, run through the forms' own handlers on the sample league.</summary>
 Public Class JobTests
-    Implements IDisposable
-
-    Private ReadOnly main As New frmMain
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
-        Next
-    End Sub
+    Inherits FormTests
 
     <Fact>
     Public Sub StartOpensTheMainWindow()
@@ -47,7 +39,7 @@ Public Class JobTests
         main.cmbLeague.SelectedIndex = 0
         ' The header row and the All-Stars team are left out.
         Assert.Equal({"1,2010,100,""North"",""Port City"",""Gulls"",1,1,1,0.5,""Gull Field""",
-                      "2,2010,100,""South"",""Harbor Town"",""Hawks"",1,1,2,0.5,""Hawk Park"""},
+                      "2,2010,100,""South"",""Harbor Town"",""Hawks"",2,1,1,0.667,""Hawk Park"""},
                      File.ReadAllLines(league & "import_export/teamlist.txt"))
         ' Game 9 is a type 1 game and does not count.
         Assert.Equal(1, fbox)

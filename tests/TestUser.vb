@@ -66,3 +66,17 @@ Module TestUser
     End Function
 
 End Module
+
+''' <summary>A test on a new main window; every window still open is closed after it.</summary>
+Public MustInherit Class FormTests
+    Implements IDisposable
+
+    Protected ReadOnly main As New frmMain
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
+
+End Class

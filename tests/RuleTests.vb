@@ -1,0 +1,41 @@
+Imports System.IO
+
+''' <summary>The rules that the jobs rest on, where they can fail.</summary>
+Public Class RuleTests
+    Inherits FormTests
+
+    <Fact>
+    Public Sub UpdateContinuesAnExistingLog()
+        Dim league = UpdatedLeague(main)
+        Answering(AddressOf main.mnuOpen.PerformClick, league & "news/html/box_scores/_")
+        main.cmbLeague.SelectedIndex = 0
+        Assert.Equal(9, lasthrnumber)
+        Answering(AddressOf main.cmdUpdate.PerformClick)
+        Dim log = File.ReadAllLines(league & "news/html/box_scores/100hrdatabase.txt")
+        Assert.Equal(16, log.Length)
+        Assert.StartsWith("9,""04/05/2010"",11,", log(8))
+        Assert.StartsWith("16,""04/06/2010"",12,", log(15))
+    End Sub
+
+    <Fact>
+    Public Sub PlayerGenerateStartsItsCountsAfreshAndCountsExtraInnings()
+        Dim reports = OpenReports(main)
+        reports.cmbPlayers.SelectedItem = "Al Adams, 11"
+        reports.cmdPlayerGenerate.PerformClick()
+        reports.cmbPlayers.SelectedItem = "Ed Evans, 21"
+        reports.cmdPlayerGenerate.PerformClick()
+        Assert.Equal(2, reports.lstReport.Items.Count)
+        Assert.Equal({2, 0, 0, 1, 1, 1, 1, 0, 0}, {rhp, lhp, first, third, extra, homehomer, awayhomer, multihomer, leadoff})
+    End Sub
+
+    <Fact>
+    Public Sub TeamPageShowsThreeDecimalsOfAnyOtherRecord()
+        Dim reports = OpenReports(main)
+        reports.cmbTeams.SelectedItem = "2010, Harbor Town Hawks"
+        reports.cmdGenerateTeam.PerformClick()
+        Answering(AddressOf reports.cmdCreateTeamHTML.PerformClick)
+        Dim page = File.ReadAllText(openexport & "home_run_log_2010_Harbor_Town_Hawks.html")
+        Assert.Contains("<td class=""sc"">2</td><td class=""sc"">1</td>" & vbCrLf & "<td class=""sc"">.667</td>", page)
+    End Sub
+
+End Class
