@@ -34,9 +34,7 @@ Public Class JobTests
     <Fact>
     Public Sub PickingALeagueListsItsTeamsAndGames()
         Dim league = NewLeague()
-        main.Show()
-        Answering(AddressOf main.mnuOpen.PerformClick, league & "news/html/box_scores/_")
-        main.cmbLeague.SelectedIndex = 0
+        PickLeague(main, league)
         ' The header row and the All-Stars team are left out.
         Assert.Equal({"1,2010,100,""North"",""Port City"",""Gulls"",1,1,1,0.5,""Gull Field""",
                       "2,2010,100,""South"",""Harbor Town"",""Hawks"",2,1,1,0.667,""Hawk Park"""},
@@ -52,9 +50,7 @@ Public Class JobTests
     <Fact>
     Public Sub UpdateLogsEveryHomeRun()
         Dim league = NewLeague()
-        main.Show()
-        Answering(AddressOf main.mnuOpen.PerformClick, league & "news/html/box_scores/_")
-        main.cmbLeague.SelectedIndex = 0
+        PickLeague(main, league)
         Dim shown = Answering(AddressOf main.cmdUpdate.PerformClick)
         Assert.Equal({"Finished Updating!"}, shown)
         Assert.Equal({"1,""04/05/2010"",11,1,23,2,""1st inning"",""0 on"",""0 out"",""at Harbor Town Hawks"",""2""",

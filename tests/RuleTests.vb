@@ -7,8 +7,7 @@ Public Class RuleTests
     <Fact>
     Public Sub UpdateContinuesAnExistingLog()
         Dim league = UpdatedLeague(main)
-        Answering(AddressOf main.mnuOpen.PerformClick, league & "news/html/box_scores/_")
-        main.cmbLeague.SelectedIndex = 0
+        PickLeague(main, league)
         Assert.Equal(9, lasthrnumber)
         Answering(AddressOf main.cmdUpdate.PerformClick)
         Dim log = File.ReadAllLines(league & "news/html/box_scores/100hrdatabase.txt")

@@ -48,12 +48,17 @@ Module TestUser
         Return shown
     End Function
 
-    ''' <summary>The sample league's box scores updated into its log, as menu, league and Update do it.</summary>
-    Function UpdatedLeague(main As frmMain) As String
-        Dim league = NewLeague()
+    ''' <summary>Picks the league's box-score folder through menu Update Database, then its league.</summary>
+    Sub PickLeague(main As frmMain, league As String)
         main.Show()
         Answering(AddressOf main.mnuOpen.PerformClick, league & "news/html/box_scores/_")
         main.cmbLeague.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>The sample league's box scores updated into its log, as menu, league and Update do it.</summary>
+    Function UpdatedLeague(main As frmMain) As String
+        Dim league = NewLeague()
+        PickLeague(main, league)
         Answering(AddressOf main.cmdUpdate.PerformClick)
         Return league
     End Function
