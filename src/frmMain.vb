@@ -46,9 +46,9 @@ Public Class frmMain
         Dim team_field As String
         Dim entire_list As String
 
-        ' Games run from fbox up to but not including lbox. Ids in between are not checked for
+        ' Games run from fbox up to and including lbox. Ids in between are not checked for
         ' league or game type here.
-        While gamenumber <> lbox
+        While gamenumber <> lbox + 1
 
             ' The first missing box score ends the whole run, even if later ones exist.
             If Not My.Computer.FileSystem.FileExists(opendir & "game_box_" & gamenumber & ".html") Then Exit While

@@ -1079,7 +1079,7 @@ Public Class frmReports
             hteamhello = teamyear & " " & teamcity
             ' teamcity is shared, so this change also carries into the file name of a later click,
             ' until a team Generate runs again.
-            teamcity = Replace(teamcity, ".", """")
+            teamcity = Replace(teamcity, ".", "")
 
             .Write("<html>" & vbCrLf)
             .Write("<head>" & vbCrLf)

@@ -17,6 +17,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub UpdateReadsTheLeaguesLastGame()
+        Dim league = NewLeague()
+        Dim games = league & "import_export/games.csv"
+        File.WriteAllLines(games, File.ReadAllLines(games).Where(Function(row) Not row.StartsWith("3;")))
+        PickLeague(main, league)
+        Answering(AddressOf main.cmdUpdate.PerformClick)
+        Dim log = File.ReadAllLines(league & "news/html/box_scores/100hrdatabase.txt")
+        Assert.Contains(log, Function(row) row.Contains(",""04/06/2010"","))
+    End Sub
+
+    <Fact>
     Public Sub PlayerGenerateStartsItsCountsAfreshAndCountsExtraInnings()
         Dim reports = OpenReports(main)
         reports.cmbPlayers.SelectedItem = "Al Adams, 11"
