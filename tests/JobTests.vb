@@ -7,16 +7,16 @@ Public Class JobTests
     <Fact>
     Public Sub StartOpensTheMainWindow()
         Dim app As New Global.WindowsApplication1.My.MyApplication
-        Dim seen As Form = Nothing
+        Dim menu As String() = Nothing
         Dim timer As New Timer With {.Interval = 50, .Enabled = True}
         AddHandler timer.Tick, Sub()
                                    timer.Dispose()
-                                   seen = app.OpenForms(0)
+                                   Dim seen As frmMain = app.OpenForms(0)
+                                   menu = seen.mnuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray()
                                    seen.Close()
                                End Sub
         app.Run(New String() {})
-        Assert.IsType(Of frmMain)(seen)
-        Assert.Equal("OOTP Home Run Log Generator", seen.Text)
+        Assert.Equal({"Update Database", "Open Database"}, menu)
     End Sub
 
     <Fact>
