@@ -450,20 +450,21 @@ Public Class frmMain
         Dim value1 As String
         Dim value2 As String
 
-        cmbLeague.Items.Clear()
-
         ' A save dialog is used to pick a folder. The filter hides all files, and the default name
         ' "_" gets the ".~#!" extension, which is then cut off to leave the folder path.
         cDialogOpen.Title = "Open Boxscore Directory"
         cDialogOpen.Filter = "Folders|*.~#!"
         cDialogOpen.FileName = "_"
-        cDialogOpen.ShowDialog()
-        ' When FileName is still "_", nothing is replaced and opendir stays "_", which is the
-        ' value the league handler tests before enabling Update.
+        ' Cancelling, or a folder too short to end in news\html\box_scores\, leaves the league
+        ' list and the folders as they were.
+        If cDialogOpen.ShowDialog() <> DialogResult.OK OrElse Len(Replace(cDialogOpen.FileName, "_.~#!", "", 1)) < 21 Then Exit Sub
+
+        cmbLeague.Items.Clear()
+
         opendir = Replace(cDialogOpen.FileName, "_.~#!", "", 1)
 
         ' The export folder is found by dropping the last 21 characters of opendir and appending
-        ' import_export\. A path shorter than 21 characters makes Left raise an error.
+        ' import_export\.
         openexport = Strings.Left(opendir, Len(opendir) - 21) & "import_export\"
 
         FileOpen(1, openexport & "leagues.csv", OpenMode.Input)
@@ -502,9 +503,11 @@ Public Class frmMain
 
         cDialogOpenDatabase.Title = "Open Home Run Database"
         cDialogOpenDatabase.Filter = "Text Files(*.txt)|*.txt"
-        cDialogOpenDatabase.ShowDialog()
-        ' opendir keeps the trailing separator. For C:\logs\3hrdatabase.txt, opendir is C:\logs\
-        ' and hrdatabase is 3hrdatabase.txt.
+        ' Cancelling, or a log in a folder too short to end in news\html\box_scores\, from which
+        ' Reports finds the export folder, leaves everything as it was.
+        If cDialogOpenDatabase.ShowDialog() <> DialogResult.OK OrElse cDialogOpenDatabase.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1 < 21 Then Exit Sub
+        ' opendir keeps the trailing separator. For C:\lg\news\html\box_scores\3hrdatabase.txt,
+        ' opendir is C:\lg\news\html\box_scores\ and hrdatabase is 3hrdatabase.txt.
         opendir = Mid(cDialogOpenDatabase.FileName, 1, cDialogOpenDatabase.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         hrdatabase = Mid(cDialogOpenDatabase.FileName, cDialogOpenDatabase.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 2, Len(cDialogOpenDatabase.FileName) - Len(opendir))
 

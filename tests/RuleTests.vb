@@ -28,6 +28,20 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub CancelledDialogsAndTooShortFoldersLeaveTheStateAsItWas()
+        main.Show()
+        Answering(AddressOf main.mnuOpenDatabase.PerformClick, Cancelled)
+        Assert.False(main.cmdReports.Enabled)
+        Dim league = NewLeague()
+        PickLeague(main, league)
+        For Each typed In {Cancelled, "/_"}
+            Answering(AddressOf main.mnuOpen.PerformClick, typed)
+            Assert.Equal(league & "news/html/box_scores/", opendir)
+            Assert.Equal({"100, Coastal League"}, main.cmbLeague.Items.Cast(Of String)())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PlayerGenerateStartsItsCountsAfreshAndCountsExtraInnings()
         Dim reports = OpenReports(main)
         reports.cmbPlayers.SelectedItem = "Al Adams, 11"

@@ -16,9 +16,13 @@ Module TestUser
         Return root
     End Function
 
+    ''' <summary>Typed into a file dialog, it cancels the dialog.</summary>
+    Public Const Cancelled As String = Nothing
+
     ''' <summary>
     ''' Runs act while answering each modal window that it opens: a file dialog gets the next of typed
-    ''' in its file name box and is accepted, a message box gets OK. Returns the messages shown.
+    ''' in its file name box and is accepted (or is cancelled), a message box gets OK. Returns the
+    ''' messages shown.
     ''' </summary>
     Function Answering(act As Action, ParamArray typed() As String) As List(Of String)
         Dim shown As New List(Of String)
@@ -31,13 +35,15 @@ Module TestUser
                 If modal Is Nothing OrElse modal Is answered Then Return
                 answered = modal
                 Dim message = modal.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim cancel = False
                 If message IsNot Nothing Then
                     shown.Add(message.GetValue(modal))
                 Else
+                    cancel = typed(nextTyped) Is Cancelled
                     modal.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = typed(nextTyped)
                     nextTyped += 1
                 End If
-                modal.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK" OrElse b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                modal.Controls.OfType(Of Button)().First(Function(b) If(cancel, b.Text = "Cancel", b.Text = "OK" OrElse b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
             End Sub
         timer.Start()
         Try
