@@ -1449,6 +1449,34 @@ Public Class frmReports
                         Loop
                         FileClose(2)
 
+                        ' The page's menu links need the league of the first home run's team
+                        ' before the page is written, so it is looked up here, as in
+                        ' cmdPlayerGenerate.
+                        If p1LoS = "" Then
+                            FileOpen(2, openexport & "teamlist.txt", OpenMode.Input)
+
+                            Do While Not EOF(2)
+                                Input(2, ptabv)
+                                Input(2, pidteam)
+                                Input(2, pleague)
+                                Input(2, pabv)
+                                Input(2, pcity)
+                                Input(2, pteam)
+                                Input(2, pwins)
+                                Input(2, ploser)
+                                Input(2, pfinish)
+                                Input(2, ppct)
+                                Input(2, pstadium)
+                                If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                                    If ptabv = vsteam Then 'we have the right team
+                                        passedID = pleague
+                                        Exit Do
+                                    End If
+                                End If
+                            Loop
+                            FileClose(2)
+                        End If
+
                         p1LoS = datepassed
                     End If
                 End If

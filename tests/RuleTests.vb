@@ -42,6 +42,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub GenerateAllLinksEachPageToItsHittersLeague()
+        Dim reports = OpenReports(main)
+        Dim teamlist = openexport & "teamlist.txt"
+        File.WriteAllText(teamlist, File.ReadAllText(teamlist).Replace("2,2010,100,", "2,2010,200,"))
+        reports.cmdGenerateAllHTML.PerformClick()
+        Assert.Contains("league_100_home.html", File.ReadAllText(openexport & "home_run_log_11.html"))
+        Assert.Contains("league_200_home.html", File.ReadAllText(openexport & "home_run_log_21.html"))
+    End Sub
+
+    <Fact>
     Public Sub PlayerGenerateStartsItsCountsAfreshAndCountsExtraInnings()
         Dim reports = OpenReports(main)
         reports.cmbPlayers.SelectedItem = "Al Adams, 11"
