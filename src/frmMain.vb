@@ -697,6 +697,9 @@ Public Class frmMain
 
         generic_counter = 1
         tbox = 0
+        ' An empty range, so that a league without such games does not keep the last league's.
+        fbox = 1
+        lbox = 0
 
         gamenumber = 1
         While Not EOF(1)
