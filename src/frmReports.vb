@@ -123,7 +123,7 @@ Public Class frmReports
         Dim recid As String
 
         Dim vsteam As String, venue As String, stadium As String
-        Dim linescore As String
+        Dim inning As String
         Dim ing As String
         ' ID is the next HR number. After the loop it is one more than the number of rows, which
         ' the HTML writer relies on.
@@ -134,12 +134,12 @@ Public Class frmReports
         multihomer = 0
         threehomer = 0
         fourhomer = 0
-        ' p1LoS holds the date of this hitter's previous home run. It starts as "" so the first
+        ' lastdate holds the date of this hitter's previous home run. It starts as "" so the first
         ' one always opens a new game.
-        Dim p1LoS As String = ""
+        Dim lastdate As String = ""
 
 
-        Dim pitcher As String, pitcherteam As String, hthrower As String, result As String, pitcherhr As String
+        Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
         Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         ' here's where we can add up stats for the hr type and inning....
@@ -164,9 +164,9 @@ Public Class frmReports
             Input(1, vsteam)
             Input(1, pitcher)
             Input(1, pitcherteam)
-            Input(1, linescore)
-            Input(1, pitcherhr)
-            Input(1, result)
+            Input(1, inning)
+            Input(1, menon)
+            Input(1, outs)
             Input(1, venue)
             Input(1, stadium)
             If hthrower = idplayer Then
@@ -175,7 +175,7 @@ Public Class frmReports
                 ' cnt counts extra home runs on the same date as the previous one: 1 means a
                 ' two-homer game, 2 three, 3 four. Same-game records must be adjacent in the file,
                 ' and two games on one date count as one game.
-                If datepassed = p1LoS Then
+                If datepassed = lastdate Then
                     cnt = cnt + 1
                 Else
 
@@ -204,10 +204,10 @@ Public Class frmReports
                 End If
 
                 Dim int As Integer = 1
-                ' The inning is the first space-separated token of the line-score text. With no
+                ' The inning is the first space-separated token of the inning text. With no
                 ' space, InStr gives 0 and Mid gets a negative length.
-                endstring = InStr(int, linescore, " ", CompareMethod.Text)
-                ing = Mid(linescore, int, endstring - int)
+                endstring = InStr(int, inning, " ", CompareMethod.Text)
+                ing = Mid(inning, int, endstring - int)
 
                 ' The last two characters of the token are dropped before Val: "10th" leaves "10"
                 ' and lands in extra. A token not starting with a number gives 0 and is counted in
@@ -237,11 +237,11 @@ Public Class frmReports
 
                 ' Only the exact strings "0 on" to "3 on" are counted. Other values still get a
                 ' row but no men-on split.
-                Select Case pitcherhr
+                Select Case menon
                     Case "0 on"
                         none = none + 1
                         ' Leadoff is counted as bases empty with nobody out.
-                        If result = "0 out" Then
+                        If outs = "0 out" Then
                             leadoff = leadoff + 1
                         End If
                     Case "1 on"
@@ -253,7 +253,7 @@ Public Class frmReports
                 End Select
 
                 ' Only the exact strings "0 out" to "2 out" are counted.
-                Select Case result
+                Select Case outs
                     Case "0 out"
                         noneout = noneout + 1
                     Case "1 out"
@@ -478,14 +478,14 @@ Public Class frmReports
 
 
                 lst.SubItems.Add(pitcherteam)
-                lst.SubItems.Add(linescore)
-                lst.SubItems.Add(pitcherhr)
-                lst.SubItems.Add(result)
+                lst.SubItems.Add(inning)
+                lst.SubItems.Add(menon)
+                lst.SubItems.Add(outs)
                 lst.SubItems.Add(venue)
                 lst.SubItems.Add(stadium)
                 ID = ID + 1
                 ' Set after the row so that the next home run compares against this one's date.
-                p1LoS = datepassed
+                lastdate = datepassed
             End If
         Loop
         ' After the loop the last game is still open, so it is tallied here with the same rules. A
@@ -708,8 +708,8 @@ Public Class frmReports
         Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim datepassed As String, recid As String
-        Dim pitcher As String, pitcherteam As String, hthrower As String, pitcherhr As String, result As String
-        Dim vsteam As String, venue As String, linescore As String, ing As String, stadium As String
+        Dim pitcher As String, pitcherteam As String, hthrower As String, menon As String, outs As String
+        Dim vsteam As String, venue As String, inning As String, ing As String, stadium As String
         Dim lst As ListViewItem
         Do While Not EOF(1)
 
@@ -719,9 +719,9 @@ Public Class frmReports
             Input(1, vsteam)
             Input(1, pitcher)
             Input(1, pitcherteam)
-            Input(1, linescore)
-            Input(1, pitcherhr)
-            Input(1, result)
+            Input(1, inning)
+            Input(1, menon)
+            Input(1, outs)
             Input(1, venue)
             Input(1, stadium)
             ' The home-run record holds only a team id, so teamlist.txt is scanned for each record
@@ -759,8 +759,8 @@ Public Class frmReports
                         homehomer = homehomer + 1
                     End If
                     Dim int As Integer = 1
-                    endstring = InStr(int, linescore, " ", CompareMethod.Text)
-                    ing = Mid(linescore, int, endstring - int)
+                    endstring = InStr(int, inning, " ", CompareMethod.Text)
+                    ing = Mid(inning, int, endstring - int)
 
                     ' Same inning parsing as the player report: two characters are dropped from
                     ' the first token.
@@ -787,10 +787,10 @@ Public Class frmReports
                             extra = extra + 1
                     End Select
 
-                    Select Case pitcherhr
+                    Select Case menon
                         Case "0 on"
                             none = none + 1
-                            If result = "0 out" Then
+                            If outs = "0 out" Then
                                 leadoff = leadoff + 1
                             End If
                         Case "1 on"
@@ -801,7 +801,7 @@ Public Class frmReports
                             threeon = threeon + 1
                     End Select
 
-                    Select Case result
+                    Select Case outs
                         Case "0 out"
                             noneout = noneout + 1
                         Case "1 out"
@@ -999,9 +999,9 @@ Public Class frmReports
                     FileClose(2)
 
                     lst.SubItems.Add(pitcherteam)
-                    lst.SubItems.Add(linescore)
-                    lst.SubItems.Add(pitcherhr)
-                    lst.SubItems.Add(result)
+                    lst.SubItems.Add(inning)
+                    lst.SubItems.Add(menon)
+                    lst.SubItems.Add(outs)
                     lst.SubItems.Add(venue)
                     lst.SubItems.Add(stadium)
                     ID = ID + 1
@@ -1216,14 +1216,14 @@ Public Class frmReports
     ''' </summary>
     Private Sub cmdGenerateAllHTML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGenerateAllHTML.Click
         Dim outFile As System.IO.StreamWriter
-        Dim hopenfor As String, hBG As String, p1LoS As String
+        Dim hopenfor As String, hBG As String, lastdate As String
         Dim hfilename As String
         Dim play As String
         Dim team As String
         Dim cnt As Integer
         Dim fname As String, lname As String, num As String, throws As String, ing As String
-        Dim recid As String, vsteam As String, venue As String, datepassed As String, linescore As String, stadium As String
-        Dim pitcher As String, pitcherteam As String, hthrower As String, result As String, pitcherhr As String
+        Dim recid As String, vsteam As String, venue As String, datepassed As String, inning As String, stadium As String
+        Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
         Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim versionstring As String, versionmajor As Integer, versionminor As Integer
@@ -1267,7 +1267,7 @@ Public Class frmReports
             threehomer = 0
             fourhomer = 0
 
-            p1LoS = ""
+            lastdate = ""
 
             ' Items are Objects, which InStr, Mid and Right convert to strings. The split at the
             ' first comma is the same as in the single-player report.
@@ -1285,9 +1285,9 @@ Public Class frmReports
                 Input(1, vsteam)
                 Input(1, pitcher)
                 Input(1, pitcherteam)
-                Input(1, linescore)
-                Input(1, pitcherhr)
-                Input(1, result)
+                Input(1, inning)
+                Input(1, menon)
+                Input(1, outs)
                 Input(1, venue)
                 Input(1, stadium)
                 ' Every record is still read, but an id without a positive value takes part in no
@@ -1296,7 +1296,7 @@ Public Class frmReports
                     If hthrower = idplayer Then
 
 
-                        If datepassed = p1LoS Then
+                        If datepassed = lastdate Then
                             cnt = cnt + 1
                         Else
                             Select Case cnt
@@ -1318,8 +1318,8 @@ Public Class frmReports
                         End If
 
                         pos = 1
-                        endstring = InStr(pos, linescore, " ", CompareMethod.Text)
-                        ing = Mid(linescore, pos, endstring - pos)
+                        endstring = InStr(pos, inning, " ", CompareMethod.Text)
+                        ing = Mid(inning, pos, endstring - pos)
 
                         Select Case Val(Strings.Left(ing, Len(ing) - 2))
                             Case 1
@@ -1344,10 +1344,10 @@ Public Class frmReports
                                 extra = extra + 1
                         End Select
 
-                        Select Case pitcherhr
+                        Select Case menon
                             Case "0 on"
                                 none = none + 1
-                                If result = "0 out" Then
+                                If outs = "0 out" Then
                                     leadoff = leadoff + 1
                                 End If
                             Case "1 on"
@@ -1358,7 +1358,7 @@ Public Class frmReports
                                 threeon = threeon + 1
                         End Select
 
-                        Select Case result
+                        Select Case outs
                             Case "0 out"
                                 noneout = noneout + 1
                             Case "1 out"
@@ -1452,7 +1452,7 @@ Public Class frmReports
                         ' The page's menu links need the league of the first home run's team
                         ' before the page is written, so it is looked up here, as in
                         ' cmdPlayerGenerate.
-                        If p1LoS = "" Then
+                        If lastdate = "" Then
                             FileOpen(2, openexport & "teamlist.txt", OpenMode.Input)
 
                             Do While Not EOF(2)
@@ -1477,7 +1477,7 @@ Public Class frmReports
                             FileClose(2)
                         End If
 
-                        p1LoS = datepassed
+                        lastdate = datepassed
                     End If
                 End If
             Loop
@@ -1594,9 +1594,9 @@ Public Class frmReports
                         Input(1, vsteam)
                         Input(1, pitcher)
                         Input(1, pitcherteam)
-                        Input(1, linescore)
-                        Input(1, pitcherhr)
-                        Input(1, result)
+                        Input(1, inning)
+                        Input(1, menon)
+                        Input(1, outs)
                         Input(1, venue)
                         Input(1, stadium)
                         ' No positive-id check here, because the outer If already ensures it.
@@ -1800,9 +1800,9 @@ Public Class frmReports
                             .Write("<td class=" & hopenfor & ">" & vsteam & "</td>")
                             .Write("<td class=" & hopenfor & ">" & pitcher & "</td>")
                             .Write("<td class=" & hopenfor & ">" & pitcherteam & "</td>")
-                            .Write("<td class=" & hopenfor & ">" & linescore & "</td>")
-                            .Write("<td class=" & hopenfor & ">" & pitcherhr & "</td>")
-                            .Write("<td class=" & hopenfor & ">" & result & "</td>")
+                            .Write("<td class=" & hopenfor & ">" & inning & "</td>")
+                            .Write("<td class=" & hopenfor & ">" & menon & "</td>")
+                            .Write("<td class=" & hopenfor & ">" & outs & "</td>")
                             .Write("<td class=" & hopenfor & ">" & venue & "</td>")
                             .Write("<td class=" & hopenfor & ">" & stadium & "</td>")
                             .Write("</tr>" & vbCrLf)
