@@ -20,7 +20,7 @@ Public Class frmReports
 
         Dim year As String
         Dim city As String
-        Dim abv As String
+        Dim subleague As String
         Dim team As String
         Dim wins As String
         Dim loser As String
@@ -75,7 +75,7 @@ Public Class frmReports
             Input(1, pnum)
             Input(1, year)
             Input(1, league)
-            Input(1, abv)
+            Input(1, subleague)
             Input(1, city)
             Input(1, team)
             Input(1, wins)
@@ -140,7 +140,7 @@ Public Class frmReports
 
 
         Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
-        Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
+        Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         ' here's where we can add up stats for the hr type and inning....
         endstring = InStr(cmbPlayers.Text, ",", CompareMethod.Binary)
@@ -307,9 +307,9 @@ Public Class frmReports
 
                 Do While Not EOF(2)
                     Input(2, ptabv)
-                    Input(2, pidteam)
+                    Input(2, pyear)
                     Input(2, pleague)
-                    Input(2, pabv)
+                    Input(2, psubleague)
                     Input(2, pcity)
                     Input(2, pteam)
                     Input(2, pwins)
@@ -319,7 +319,7 @@ Public Class frmReports
                     Input(2, pstadium)
                     ' A team id maps to a different teamlist record each season, so the lookup
                     ' needs both the year (the last four characters of the date) and the team id.
-                    If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                    If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                         If ptabv = vsteam Then 'we have the right team
                             vsteam = pcity
                             ' The league field of the first home run's team becomes passedID,
@@ -428,9 +428,9 @@ Public Class frmReports
 
                 Do While Not EOF(2)
                     Input(2, ptabv)
-                    Input(2, pidteam)
+                    Input(2, pyear)
                     Input(2, pleague)
-                    Input(2, pabv)
+                    Input(2, psubleague)
                     Input(2, pcity)
                     Input(2, pteam)
                     Input(2, pwins)
@@ -438,11 +438,11 @@ Public Class frmReports
                     Input(2, pfinish)
                     Input(2, ppct)
                     Input(2, pstadium)
-                    If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                    If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                         If ptabv = pitcherteam Then 'we have the right team
-                            ' The pitcher's team shows as its city, with the team's abbreviation
-                            ' field in parentheses.
-                            pitcherteam = pcity & " (" & pabv & ")"
+                            ' The pitcher's team shows as its city, with its sub-league in
+                            ' parentheses.
+                            pitcherteam = pcity & " (" & psubleague & ")"
                             Exit Do
                         End If
                     End If
@@ -455,9 +455,9 @@ Public Class frmReports
 
                 Do While Not EOF(2)
                     Input(2, ptabv)
-                    Input(2, pidteam)
+                    Input(2, pyear)
                     Input(2, pleague)
-                    Input(2, pabv)
+                    Input(2, psubleague)
                     Input(2, pcity)
                     Input(2, pteam)
                     Input(2, pwins)
@@ -465,7 +465,7 @@ Public Class frmReports
                     Input(2, pfinish)
                     Input(2, ppct)
                     Input(2, pstadium)
-                    If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                    If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                         ' The stadium field holds a team id and is replaced by that team's stadium
                         ' for the season. An id not found stays as the raw id.
                         If stadium = ptabv Then 'we have the right team
@@ -705,7 +705,7 @@ Public Class frmReports
         hdrPlyrTeam.Width = 0
         FileOpen(1, opendir & hrdatabase, OpenMode.Input)
 
-        Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
+        Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim datepassed As String, recid As String
         Dim pitcher As String, pitcherteam As String, hthrower As String, menon As String, outs As String
@@ -731,9 +731,9 @@ Public Class frmReports
 
             Do While Not EOF(2)
                 Input(2, ptabv)
-                Input(2, pidteam)
+                Input(2, pyear)
                 Input(2, pleague)
-                Input(2, pabv)
+                Input(2, psubleague)
                 Input(2, pcity)
                 Input(2, pteam)
                 Input(2, pwins)
@@ -741,7 +741,7 @@ Public Class frmReports
                 Input(2, pfinish)
                 Input(2, ppct)
                 Input(2, pstadium)
-                If pidteam = teamyear Then
+                If pyear = teamyear Then
                     If vsteam = ptabv Then
                         vsteam = pcity & " " & pteam
                         Exit Do
@@ -844,9 +844,9 @@ Public Class frmReports
 
                     Do While Not EOF(2)
                         Input(2, ptabv)
-                        Input(2, pidteam)
+                        Input(2, pyear)
                         Input(2, pleague)
-                        Input(2, pabv)
+                        Input(2, psubleague)
                         Input(2, pcity)
                         Input(2, pteam)
                         Input(2, pwins)
@@ -855,7 +855,7 @@ Public Class frmReports
                         Input(2, ppct)
                         Input(2, pstadium)
                         ' Because of the year check above, teamyear equals the record's year here.
-                        If pidteam = teamyear Then ' we have the right year
+                        If pyear = teamyear Then ' we have the right year
                             If ptabv = vsteam Then 'we have the right team
                                 vsteam = pcity
                                 Exit Do
@@ -954,9 +954,9 @@ Public Class frmReports
 
                     Do While Not EOF(2)
                         Input(2, ptabv)
-                        Input(2, pidteam)
+                        Input(2, pyear)
                         Input(2, pleague)
-                        Input(2, pabv)
+                        Input(2, psubleague)
                         Input(2, pcity)
                         Input(2, pteam)
                         Input(2, pwins)
@@ -964,9 +964,9 @@ Public Class frmReports
                         Input(2, pfinish)
                         Input(2, ppct)
                         Input(2, pstadium)
-                        If pidteam = teamyear Then ' we have the right year
+                        If pyear = teamyear Then ' we have the right year
                             If ptabv = pitcherteam Then 'we have the right team
-                                pitcherteam = pcity & " (" & pabv & ")"
+                                pitcherteam = pcity & " (" & psubleague & ")"
                                 Exit Do
                             End If
                         End If
@@ -979,9 +979,9 @@ Public Class frmReports
 
                     Do While Not EOF(2)
                         Input(2, ptabv)
-                        Input(2, pidteam)
+                        Input(2, pyear)
                         Input(2, pleague)
-                        Input(2, pabv)
+                        Input(2, psubleague)
                         Input(2, pcity)
                         Input(2, pteam)
                         Input(2, pwins)
@@ -989,7 +989,7 @@ Public Class frmReports
                         Input(2, pfinish)
                         Input(2, ppct)
                         Input(2, pstadium)
-                        If pidteam = teamyear Then ' we have the right year
+                        If pyear = teamyear Then ' we have the right year
                             If stadium = ptabv Then 'we have the right team
                                 stadium = pstadium
                                 Exit Do
@@ -1026,7 +1026,7 @@ Public Class frmReports
 
         Dim abv As String, year As String, team As String, stadium As String
         Dim city As String, wins As String, loser As String, pct As String
-        Dim finish As String, league As String, leagueabv As String
+        Dim finish As String, league As String, subleague As String
         Dim outFile As System.IO.StreamWriter
         Dim hteamhello As String, hfilename As String
         Dim versionstring As String, versionmajor As Integer, versionminor As Integer
@@ -1046,7 +1046,7 @@ Public Class frmReports
                 Input(1, abv)
                 Input(1, year)
                 Input(1, league)
-                Input(1, leagueabv)
+                Input(1, subleague)
                 Input(1, city)
                 Input(1, team)
                 Input(1, wins)
@@ -1224,7 +1224,7 @@ Public Class frmReports
         Dim fname As String, lname As String, num As String, throws As String, ing As String
         Dim recid As String, vsteam As String, venue As String, datepassed As String, inning As String, stadium As String
         Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
-        Dim ptabv As String, pidteam As String, pleague As String, pabv As String, pcity As String, pteam As String
+        Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim versionstring As String, versionmajor As Integer, versionminor As Integer
         Dim int As Integer, pos As Integer
@@ -1457,9 +1457,9 @@ Public Class frmReports
 
                             Do While Not EOF(2)
                                 Input(2, ptabv)
-                                Input(2, pidteam)
+                                Input(2, pyear)
                                 Input(2, pleague)
-                                Input(2, pabv)
+                                Input(2, psubleague)
                                 Input(2, pcity)
                                 Input(2, pteam)
                                 Input(2, pwins)
@@ -1467,7 +1467,7 @@ Public Class frmReports
                                 Input(2, pfinish)
                                 Input(2, ppct)
                                 Input(2, pstadium)
-                                If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                                If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                                     If ptabv = vsteam Then 'we have the right team
                                         passedID = pleague
                                         Exit Do
@@ -1631,9 +1631,9 @@ Public Class frmReports
 
                             Do While Not EOF(2)
                                 Input(2, ptabv)
-                                Input(2, pidteam)
+                                Input(2, pyear)
                                 Input(2, pleague)
-                                Input(2, pabv)
+                                Input(2, psubleague)
                                 Input(2, pcity)
                                 Input(2, pteam)
                                 Input(2, pwins)
@@ -1642,7 +1642,7 @@ Public Class frmReports
                                 Input(2, ppct)
                                 Input(2, pstadium)
 
-                                If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                                If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                                     If ptabv = vsteam Then 'we have the right team
                                         vsteam = pcity
                                         If ID = 1 Then passedID = pleague
@@ -1739,9 +1739,9 @@ Public Class frmReports
 
                             Do While Not EOF(2)
                                 Input(2, ptabv)
-                                Input(2, pidteam)
+                                Input(2, pyear)
                                 Input(2, pleague)
-                                Input(2, pabv)
+                                Input(2, psubleague)
                                 Input(2, pcity)
                                 Input(2, pteam)
                                 Input(2, pwins)
@@ -1749,9 +1749,9 @@ Public Class frmReports
                                 Input(2, pfinish)
                                 Input(2, ppct)
                                 Input(2, pstadium)
-                                If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                                If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                                     If ptabv = pitcherteam Then 'we have the right team
-                                        pitcherteam = pcity & " (" & pabv & ")"
+                                        pitcherteam = pcity & " (" & psubleague & ")"
                                         Exit Do
                                     End If
                                 End If
@@ -1764,9 +1764,9 @@ Public Class frmReports
 
                             Do While Not EOF(2)
                                 Input(2, ptabv)
-                                Input(2, pidteam)
+                                Input(2, pyear)
                                 Input(2, pleague)
-                                Input(2, pabv)
+                                Input(2, psubleague)
                                 Input(2, pcity)
                                 Input(2, pteam)
                                 Input(2, pwins)
@@ -1774,7 +1774,7 @@ Public Class frmReports
                                 Input(2, pfinish)
                                 Input(2, ppct)
                                 Input(2, pstadium)
-                                If pidteam = Strings.Right(datepassed, 4) Then ' we have the right year
+                                If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                                     If stadium = ptabv Then 'we have the right team
                                         stadium = pstadium
                                         Exit Do
