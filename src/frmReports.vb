@@ -122,7 +122,7 @@ Public Class frmReports
         Dim datepassed As String
         Dim recid As String
 
-        Dim vsteam As String, venue As String, stadium As String
+        Dim hitterteam As String, venue As String, stadium As String
         Dim inning As String
         Dim ing As String
         ' ID is the next HR number. After the loop it is one more than the number of rows, which
@@ -139,7 +139,7 @@ Public Class frmReports
         Dim lastdate As String = ""
 
 
-        Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
+        Dim pitcher As String, pitcherteam As String, hitter As String, outs As String, menon As String
         Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         ' here's where we can add up stats for the hr type and inning....
@@ -160,8 +160,8 @@ Public Class frmReports
         Do While Not EOF(1)
             Input(1, recid)
             Input(1, datepassed)
-            Input(1, hthrower)
-            Input(1, vsteam)
+            Input(1, hitter)
+            Input(1, hitterteam)
             Input(1, pitcher)
             Input(1, pitcherteam)
             Input(1, inning)
@@ -169,7 +169,7 @@ Public Class frmReports
             Input(1, outs)
             Input(1, venue)
             Input(1, stadium)
-            If hthrower = idplayer Then
+            If hitter = idplayer Then
 
 
                 ' cnt counts extra home runs on the same date as the previous one: 1 means a
@@ -269,8 +269,8 @@ Public Class frmReports
                 ' calls below must not change.
                 lst = lstReport.Items.Add(ID)
                 lst.SubItems.Add(datepassed)
-                'Input hitter from DB hthrower variable
-                Dim hthrowerfname As String, hthrowerlname As String
+                'Input hitter from DB hitter variable
+                Dim fname As String, lname As String
                 ' players.csv is rescanned from the top for each home run on channel 2. Channel 1
                 ' stays open on the home-run file, so the lookups must never use 1, and channel 2
                 ' must be closed before the next FileOpen(2).
@@ -283,25 +283,25 @@ Public Class frmReports
                     endstring = InStr(int, dte, ";", CompareMethod.Text)
                     num = Mid(dte, int, endstring - int)
                     If Val(num) <> 0.0 Then
-                        ' If no line carries this id, hthrower keeps the raw id and the row shows
+                        ' If no line carries this id, hitter keeps the raw id and the row shows
                         ' that.
-                        If num = hthrower Then
+                        If num = hitter Then
                             int = endstring + 1
                             endstring = InStr(int, dte, ";", CompareMethod.Text)
-                            hthrowerfname = Replace(Mid(dte, int, endstring - int), """", "")
+                            fname = Replace(Mid(dte, int, endstring - int), """", "")
                             int = endstring + 1
                             endstring = InStr(int, dte, ";", CompareMethod.Text)
-                            hthrowerlname = Replace(Mid(dte, int, endstring - int), """", "")
-                            hthrower = hthrowerfname + " " + hthrowerlname
+                            lname = Replace(Mid(dte, int, endstring - int), """", "")
+                            hitter = fname + " " + lname
                             Exit Do
                         End If
                     End If
                     int = 1
                 Loop
                 FileClose(2)
-                lst.SubItems.Add(hthrower)
+                lst.SubItems.Add(hitter)
 
-                'Input hitter team from DB vsteam variable
+                'Input hitter team from DB hitterteam variable
                 FileOpen(2, openexport & "teamlist.txt", OpenMode.Input)
 
 
@@ -320,8 +320,8 @@ Public Class frmReports
                     ' A team id maps to a different teamlist record each season, so the lookup
                     ' needs both the year (the last four characters of the date) and the team id.
                     If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
-                        If ptabv = vsteam Then 'we have the right team
-                            vsteam = pcity
+                        If ptabv = hitterteam Then 'we have the right team
+                            hitterteam = pcity
                             ' The league field of the first home run's team becomes passedID,
                             ' which cmdHTML puts into every menu link. If that team is not found,
                             ' passedID keeps its earlier value.
@@ -333,7 +333,7 @@ Public Class frmReports
                 FileClose(2)
 
 
-                lst.SubItems.Add(vsteam)
+                lst.SubItems.Add(hitterteam)
 
                 'Input rhp....
                 Dim throws As String
@@ -349,10 +349,10 @@ Public Class frmReports
                         If num = pitcher Then
                             int = endstring + 1
                             endstring = InStr(int, dte, ";", CompareMethod.Text)
-                            hthrowerfname = Replace(Mid(dte, int, endstring - int), """", "")
+                            fname = Replace(Mid(dte, int, endstring - int), """", "")
                             int = endstring + 1
                             endstring = InStr(int, dte, ";", CompareMethod.Text)
-                            hthrowerlname = Replace(Mid(dte, int, endstring - int), """", "")
+                            lname = Replace(Mid(dte, int, endstring - int), """", "")
                             int = endstring + 1
                             endstring = InStr(int, dte, ";", CompareMethod.Text)
                             int = endstring + 1
@@ -415,7 +415,7 @@ Public Class frmReports
                             End Select
                             ' pitcher now holds "first last (hand)" instead of the id. A pitcher
                             ' not found keeps the raw id and adds no hand count.
-                            pitcher = hthrowerfname + " " + hthrowerlname + " (" + throws + ")"
+                            pitcher = fname + " " + lname + " (" + throws + ")"
                             Exit Do 'found pitcher, get out of loop
                         End If
                     End If
@@ -708,15 +708,15 @@ Public Class frmReports
         Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim datepassed As String, recid As String
-        Dim pitcher As String, pitcherteam As String, hthrower As String, menon As String, outs As String
-        Dim vsteam As String, venue As String, inning As String, ing As String, stadium As String
+        Dim pitcher As String, pitcherteam As String, hitter As String, menon As String, outs As String
+        Dim hitterteam As String, venue As String, inning As String, ing As String, stadium As String
         Dim lst As ListViewItem
         Do While Not EOF(1)
 
             Input(1, recid)
             Input(1, datepassed)
-            Input(1, hthrower)
-            Input(1, vsteam)
+            Input(1, hitter)
+            Input(1, hitterteam)
             Input(1, pitcher)
             Input(1, pitcherteam)
             Input(1, inning)
@@ -742,8 +742,8 @@ Public Class frmReports
                 Input(2, ppct)
                 Input(2, pstadium)
                 If pyear = teamyear Then
-                    If vsteam = ptabv Then
-                        vsteam = pcity & " " & pteam
+                    If hitterteam = ptabv Then
+                        hitterteam = pcity & " " & pteam
                         Exit Do
                     End If
                 End If
@@ -751,7 +751,7 @@ Public Class frmReports
             FileClose(2)
             ' Both checks are needed. The name lookup used teamyear, so the date's year must match
             ' too, to keep other seasons out.
-            If vsteam = teamcity Then
+            If hitterteam = teamcity Then
                 If Strings.Right(datepassed, 4) = teamyear Then
                     If Strings.Left(venue, 2) = "at" Then
                         awayhomer = awayhomer + 1
@@ -811,8 +811,8 @@ Public Class frmReports
                     End Select
                     lst = lstReport.Items.Add(ID)
                     lst.SubItems.Add(datepassed)
-                    'Input hitter from DB hthrower variable
-                    Dim hthrowerfname As String, hthrowerlname As String
+                    'Input hitter from DB hitter variable
+                    Dim fname As String, lname As String
                     FileOpen(2, openexport & "players.csv", OpenMode.Input)
                     Dim num As String
                     int = 1
@@ -822,23 +822,23 @@ Public Class frmReports
                         endstring = InStr(int, dte, ";", CompareMethod.Text)
                         num = Mid(dte, int, endstring - int)
                         If Val(num) <> 0.0 Then
-                            If num = hthrower Then
+                            If num = hitter Then
                                 int = endstring + 1
                                 endstring = InStr(int, dte, ";", CompareMethod.Text)
-                                hthrowerfname = Replace(Mid(dte, int, endstring - int), """", "")
+                                fname = Replace(Mid(dte, int, endstring - int), """", "")
                                 int = endstring + 1
                                 endstring = InStr(int, dte, ";", CompareMethod.Text)
-                                hthrowerlname = Replace(Mid(dte, int, endstring - int), """", "")
-                                hthrower = hthrowerfname + " " + hthrowerlname
+                                lname = Replace(Mid(dte, int, endstring - int), """", "")
+                                hitter = fname + " " + lname
                                 Exit Do
                             End If
                         End If
                         int = 1
                     Loop
                     FileClose(2)
-                    lst.SubItems.Add(hthrower)
+                    lst.SubItems.Add(hitter)
 
-                    'Input team - idteam from DB vsteam variable
+                    'Input team - idteam from DB hitterteam variable
                     FileOpen(2, openexport & "teamlist.txt", OpenMode.Input)
 
 
@@ -856,8 +856,8 @@ Public Class frmReports
                         Input(2, pstadium)
                         ' Because of the year check above, teamyear equals the record's year here.
                         If pyear = teamyear Then ' we have the right year
-                            If ptabv = vsteam Then 'we have the right team
-                                vsteam = pcity
+                            If ptabv = hitterteam Then 'we have the right team
+                                hitterteam = pcity
                                 Exit Do
                             End If
                         End If
@@ -865,7 +865,7 @@ Public Class frmReports
                     FileClose(2)
 
 
-                    lst.SubItems.Add(vsteam)
+                    lst.SubItems.Add(hitterteam)
 
                     'Input rhp....
                     Dim throws As String
@@ -880,10 +880,10 @@ Public Class frmReports
                             If num = pitcher Then
                                 int = endstring + 1
                                 endstring = InStr(int, dte, ";", CompareMethod.Text)
-                                hthrowerfname = Replace(Mid(dte, int, endstring - int), """", "")
+                                fname = Replace(Mid(dte, int, endstring - int), """", "")
                                 int = endstring + 1
                                 endstring = InStr(int, dte, ";", CompareMethod.Text)
-                                hthrowerlname = Replace(Mid(dte, int, endstring - int), """", "")
+                                lname = Replace(Mid(dte, int, endstring - int), """", "")
                                 int = endstring + 1
                                 endstring = InStr(int, dte, ";", CompareMethod.Text)
                                 int = endstring + 1
@@ -941,7 +941,7 @@ Public Class frmReports
                                         throws = "L"
                                         lhp = lhp + 1
                                 End Select
-                                pitcher = hthrowerfname + " " + hthrowerlname + " (" + throws + ")"
+                                pitcher = fname + " " + lname + " (" + throws + ")"
                                 Exit Do 'found pitcher, get out of loop
                             End If
                         End If
@@ -1222,8 +1222,8 @@ Public Class frmReports
         Dim team As String
         Dim cnt As Integer
         Dim fname As String, lname As String, num As String, throws As String, ing As String
-        Dim recid As String, vsteam As String, venue As String, datepassed As String, inning As String, stadium As String
-        Dim pitcher As String, pitcherteam As String, hthrower As String, outs As String, menon As String
+        Dim recid As String, hitterteam As String, venue As String, datepassed As String, inning As String, stadium As String
+        Dim pitcher As String, pitcherteam As String, hitter As String, outs As String, menon As String
         Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
         Dim versionstring As String, versionmajor As Integer, versionminor As Integer
@@ -1281,8 +1281,8 @@ Public Class frmReports
 
                 Input(1, recid)
                 Input(1, datepassed)
-                Input(1, hthrower)
-                Input(1, vsteam)
+                Input(1, hitter)
+                Input(1, hitterteam)
                 Input(1, pitcher)
                 Input(1, pitcherteam)
                 Input(1, inning)
@@ -1293,7 +1293,7 @@ Public Class frmReports
                 ' Every record is still read, but an id without a positive value takes part in no
                 ' tally and gets no page.
                 If Val(idplayer) > 0.0 Then
-                    If hthrower = idplayer Then
+                    If hitter = idplayer Then
 
 
                         If datepassed = lastdate Then
@@ -1468,7 +1468,7 @@ Public Class frmReports
                                 Input(2, ppct)
                                 Input(2, pstadium)
                                 If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
-                                    If ptabv = vsteam Then 'we have the right team
+                                    If ptabv = hitterteam Then 'we have the right team
                                         passedID = pleague
                                         Exit Do
                                     End If
@@ -1590,8 +1590,8 @@ Public Class frmReports
 
                         Input(1, recid)
                         Input(1, datepassed)
-                        Input(1, hthrower)
-                        Input(1, vsteam)
+                        Input(1, hitter)
+                        Input(1, hitterteam)
                         Input(1, pitcher)
                         Input(1, pitcherteam)
                         Input(1, inning)
@@ -1600,7 +1600,7 @@ Public Class frmReports
                         Input(1, venue)
                         Input(1, stadium)
                         ' No positive-id check here, because the outer If already ensures it.
-                        If hthrower = idplayer Then
+                        If hitter = idplayer Then
 
                             FileOpen(2, openexport & "players.csv", OpenMode.Input)
                             pos = 1
@@ -1610,14 +1610,14 @@ Public Class frmReports
                                 endstring = InStr(pos, dte, ";", CompareMethod.Text)
                                 num = Mid(dte, pos, endstring - pos)
                                 If Val(num) <> 0.0 Then
-                                    If num = hthrower Then
+                                    If num = hitter Then
                                         pos = endstring + 1
                                         endstring = InStr(pos, dte, ";", CompareMethod.Text)
                                         fname = Replace(Mid(dte, pos, endstring - pos), """", "")
                                         pos = endstring + 1
                                         endstring = InStr(pos, dte, ";", CompareMethod.Text)
                                         lname = Replace(Mid(dte, pos, endstring - pos), """", "")
-                                        hthrower = fname & " " & lname
+                                        hitter = fname & " " & lname
                                         Exit Do
                                     End If
                                 End If
@@ -1643,8 +1643,8 @@ Public Class frmReports
                                 Input(2, pstadium)
 
                                 If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
-                                    If ptabv = vsteam Then 'we have the right team
-                                        vsteam = pcity
+                                    If ptabv = hitterteam Then 'we have the right team
+                                        hitterteam = pcity
                                         If ID = 1 Then passedID = pleague
                                         Exit Do
                                     End If
@@ -1795,9 +1795,9 @@ Public Class frmReports
                             End If
                             .Write("<td class=" & hBG & ">" & ID & "</td>")
                             .Write("<td class=" & hopenfor & ">" & datepassed & "</td>")
-                            ' vsteam (hitter team), pitcher and pitcherteam go out in the header's
-                            ' order: Team, Pitcher, Opponent.
-                            .Write("<td class=" & hopenfor & ">" & vsteam & "</td>")
+                            ' hitterteam, pitcher and pitcherteam go out in the header's order:
+                            ' Team, Pitcher, Opponent.
+                            .Write("<td class=" & hopenfor & ">" & hitterteam & "</td>")
                             .Write("<td class=" & hopenfor & ">" & pitcher & "</td>")
                             .Write("<td class=" & hopenfor & ">" & pitcherteam & "</td>")
                             .Write("<td class=" & hopenfor & ">" & inning & "</td>")
