@@ -19,9 +19,9 @@ Public Class frmMain
         gamenumber = fbox
 
         Dim player_number As Integer
-        Dim player_turn As Integer
+        Dim batter_number As Integer
         Dim pitcher_number As Integer
-        Dim generic_string2 As String
+        Dim player_name As String
         Dim inning_number As String
         Dim runners_on As String
         Dim outs As String
@@ -39,7 +39,7 @@ Public Class frmMain
         Dim pitching_team As String
         Dim away_team_name As String
         Dim opponent As String
-        Dim list_of_teams As String
+        Dim game_date As String
         Dim begin_string As Integer
         Dim home_abbrev As String, home_name As String
         Dim section As String
@@ -109,10 +109,10 @@ Public Class frmMain
                 generic_counter = endstring + 1
                 generic_string = "<"
                 endstring = InStr(generic_counter, section, generic_string, CompareMethod.Text)
-                generic_string2 = Mid(section, generic_counter, endstring - generic_counter)
+                player_name = Mid(section, generic_counter, endstring - generic_counter)
                 ' These four fields are read back in the same order by the Input calls in the home
                 ' run lookups, so both sides have to stay in step.
-                WriteLine(3, player_number, generic_string2, team_name_away, team_abbrev_away)
+                WriteLine(3, player_number, player_name, team_name_away, team_abbrev_away)
             Loop
 
             generic_counter = begin_string
@@ -147,8 +147,8 @@ Public Class frmMain
                 generic_counter = endstring + 1
                 generic_string = "<"
                 endstring = InStr(generic_counter, section, generic_string, CompareMethod.Text)
-                generic_string2 = Mid(section, generic_counter, endstring - generic_counter)
-                WriteLine(4, player_number, generic_string2, team_name_home, team_abbrev_home)
+                player_name = Mid(section, generic_counter, endstring - generic_counter)
+                WriteLine(4, player_number, player_name, team_name_home, team_abbrev_home)
             Loop
 
             generic_counter = begin_string
@@ -182,8 +182,8 @@ Public Class frmMain
                 generic_counter = endstring + 1
                 generic_string = "<"
                 endstring = InStr(generic_counter, section, generic_string, CompareMethod.Text)
-                generic_string2 = Mid(section, generic_counter, endstring - generic_counter)
-                WriteLine(3, player_number, generic_string2, team_name_away, team_abbrev_away)
+                player_name = Mid(section, generic_counter, endstring - generic_counter)
+                WriteLine(3, player_number, player_name, team_name_away, team_abbrev_away)
             Loop
 
             ' File 3 is closed only after the away pitchers are written, because batters and
@@ -221,8 +221,8 @@ Public Class frmMain
                 generic_counter = endstring + 1
                 generic_string = "<"
                 endstring = InStr(generic_counter, section, generic_string, CompareMethod.Text)
-                generic_string2 = Mid(section, generic_counter, endstring - generic_counter)
-                WriteLine(4, player_number, generic_string2, team_name_home, team_abbrev_home)
+                player_name = Mid(section, generic_counter, endstring - generic_counter)
+                WriteLine(4, player_number, player_name, team_name_home, team_abbrev_home)
             Loop
 
             FileClose(4)
@@ -246,9 +246,9 @@ Public Class frmMain
             generic_counter = endstring + 1
             generic_string = "-"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
-            ' list_of_teams is the trimmed text after the first comma that follows "Game ID:", up
+            ' game_date is the trimmed text after the first comma that follows "Game ID:", up
             ' to the next "-".
-            list_of_teams = Trim(Mid(dte, generic_counter, endstring - generic_counter))
+            game_date = Trim(Mid(dte, generic_counter, endstring - generic_counter))
 
             generic_counter = 1
 
@@ -272,7 +272,7 @@ Public Class frmMain
                     generic_counter = endstring + 7
                     generic_string = ".html"
                     endstring = InStr(generic_counter, entire_list, generic_string, CompareMethod.Text)
-                    player_turn = Mid(entire_list, generic_counter, endstring - generic_counter)
+                    batter_number = Mid(entire_list, generic_counter, endstring - generic_counter)
 
                     FileOpen(3, opendir & "teamtemp1.txt", OpenMode.Input)
 
@@ -281,10 +281,10 @@ Public Class frmMain
                     ' the previous home run.
                     Do Until EOF(3)
                         Input(3, player_number)
-                        Input(3, generic_string2)
+                        Input(3, player_name)
                         Input(3, read_team_name)
                         Input(3, team_abbrev_away)
-                        If player_turn = player_number Then
+                        If batter_number = player_number Then
                             batting_team = team_abbrev_away
                             Exit Do
                         End If
@@ -296,12 +296,12 @@ Public Class frmMain
 
                     Do Until EOF(4)
                         Input(4, player_number)
-                        Input(4, generic_string2)
+                        Input(4, player_name)
                         Input(4, read_team_name)
                         ' Every row of teamtemp2 carries the home abbreviation, so reading into
                         ' team_abbrev_home leaves the value used for team_field unchanged.
                         Input(4, team_abbrev_home)
-                        If player_turn = player_number Then
+                        If batter_number = player_number Then
                             batting_team = team_abbrev_home
                             Exit Do
                         End If
@@ -352,10 +352,10 @@ Public Class frmMain
 
                         Do Until EOF(3)
                             Input(3, player_number)
-                            Input(3, generic_string2)
+                            Input(3, player_name)
                             Input(3, read_team_name)
                             Input(3, team_abbrev_away)
-                            If pitcher_name = generic_string2 Then
+                            If pitcher_name = player_name Then
                                 pitcher_number = player_number
                                 pitching_team = team_abbrev_away
                                 Exit Do
@@ -368,10 +368,10 @@ Public Class frmMain
 
                         Do Until EOF(4)
                             Input(4, player_number)
-                            Input(4, generic_string2)
+                            Input(4, player_name)
                             Input(4, read_team_name)
                             Input(4, team_abbrev_home)
-                            If pitcher_name = generic_string2 Then
+                            If pitcher_name = player_name Then
                                 pitcher_number = player_number
                                 pitching_team = team_abbrev_home
                                 Exit Do
@@ -403,7 +403,7 @@ Public Class frmMain
                         ' there are none. The first field must stay the home run number, because
                         ' the league handler rebuilds lasthrnumber from the text before the first
                         ' comma of the log's last line.
-                        WriteLine(2, hrnumber, list_of_teams, player_turn, Val(batting_team), pitcher_number, Val(pitching_team), inning_number, runners_on, outs, opponent, team_field)
+                        WriteLine(2, hrnumber, game_date, batter_number, Val(batting_team), pitcher_number, Val(pitching_team), inning_number, runners_on, outs, opponent, team_field)
 
                         ' Numbers continue across games and across runs, starting from
                         ' lasthrnumber.
@@ -446,9 +446,9 @@ Public Class frmMain
 
     Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
 
-        Dim comma1 As Integer
-        Dim value1 As String
-        Dim value2 As String
+        Dim field_end As Integer
+        Dim league_id As String
+        Dim league_name As String
 
         ' A save dialog is used to pick a folder. The filter hides all files, and the default name
         ' "_" gets the ".~#!" extension, which is then cut off to leave the folder path.
@@ -472,16 +472,16 @@ Public Class frmMain
         Dim generic_counter As Integer = 1
         Do Until EOF(1)
             dte = LineInput(1)
-            comma1 = InStr(generic_counter, dte, ";", CompareMethod.Text)
-            value1 = Mid(dte, generic_counter, comma1 - generic_counter)
+            field_end = InStr(generic_counter, dte, ";", CompareMethod.Text)
+            league_id = Mid(dte, generic_counter, field_end - generic_counter)
             ' Rows whose first field is not a positive number, such as a header, are skipped.
-            If Val(value1) > 0 Then
-                generic_counter = comma1 + 1
-                comma1 = InStr(generic_counter, dte, ";", CompareMethod.Text)
-                value2 = Mid(dte, generic_counter, comma1 - generic_counter)
+            If Val(league_id) > 0 Then
+                generic_counter = field_end + 1
+                field_end = InStr(generic_counter, dte, ";", CompareMethod.Text)
+                league_name = Mid(dte, generic_counter, field_end - generic_counter)
                 ' The league handler splits the item text "id, name" at its first comma, so league
                 ' names may contain commas.
-                cmbLeague.Items.Add(Val(value1) & ", " & Replace(value2, """", "", 1))
+                cmbLeague.Items.Add(Val(league_id) & ", " & Replace(league_name, """", "", 1))
             End If
             generic_counter = 1
         Loop
@@ -522,8 +522,8 @@ Public Class frmMain
         Dim generic_string As String
 
         Dim begin_string As Integer = InStr(cmbLeague.Text, ",", CompareMethod.Text)
-        ' value1 is the league id, the text before the first comma of the item.
-        Dim value1 As String = Mid(cmbLeague.Text, 1, begin_string - 1)
+        ' The league id is the text before the first comma of the item.
+        Dim league_id As String = Mid(cmbLeague.Text, 1, begin_string - 1)
 
         FileOpen(1, openexport & "games.csv", OpenMode.Input)
 
@@ -553,10 +553,10 @@ Public Class frmMain
         Dim league_field As String
         Dim sub_league_id As String
         Dim record_team As String
-        Dim record_field3 As String
-        Dim record_field4 As String
-        Dim record_field5 As String
-        Dim record_field6 As String
+        Dim record_wins As String
+        Dim record_losses As String
+        Dim record_finish As String
+        Dim record_pct As String
         Dim park_number As String
         Dim park_name As String
         Dim sub_league_field As String
@@ -611,16 +611,16 @@ Public Class frmMain
                                 begin_string = InStr(generic_counter, generic_string, ";", CompareMethod.Text)
                                 ' Fields 3 to 6 of the team's record row are kept; field 2 is
                                 ' skipped.
-                                record_field3 = Mid(generic_string, generic_counter, begin_string - generic_counter)
+                                record_wins = Mid(generic_string, generic_counter, begin_string - generic_counter)
                                 generic_counter = begin_string + 1
                                 begin_string = InStr(generic_counter, generic_string, ";", CompareMethod.Text)
-                                record_field4 = Mid(generic_string, generic_counter, begin_string - generic_counter)
+                                record_losses = Mid(generic_string, generic_counter, begin_string - generic_counter)
                                 generic_counter = begin_string + 1
                                 begin_string = InStr(generic_counter, generic_string, ";", CompareMethod.Text)
-                                record_field5 = Mid(generic_string, generic_counter, begin_string - generic_counter)
+                                record_finish = Mid(generic_string, generic_counter, begin_string - generic_counter)
                                 generic_counter = begin_string + 1
                                 begin_string = InStr(generic_counter, generic_string, ";", CompareMethod.Text)
-                                record_field6 = Mid(generic_string, generic_counter, begin_string - generic_counter)
+                                record_pct = Mid(generic_string, generic_counter, begin_string - generic_counter)
                                 FileOpen(3, openexport & "parks.csv", OpenMode.Input)
                                 generic_counter = 1
                                 While Not EOF(3)
@@ -673,7 +673,7 @@ Public Class frmMain
                                 ' full set of team rows, one for every team in teams.csv and not
                                 ' only the chosen league. Nothing here clears the file.
                                 FileOpen(4, openexport & "teamlist.txt", OpenMode.Append)
-                                WriteLine(4, Val(team_number), Val(date_part), Val(league_field), sub_league_id, team_name, team_nickname, Val(record_field3), Val(record_field4), Val(record_field5), Val(record_field6), park_name)
+                                WriteLine(4, Val(team_number), Val(date_part), Val(league_field), sub_league_id, team_name, team_nickname, Val(record_wins), Val(record_losses), Val(record_finish), Val(record_pct), park_name)
                                 FileClose(4)
                                 ' Only the first record row for the team is used.
                                 Exit While
@@ -725,7 +725,7 @@ Public Class frmMain
             begin_string = InStr(generic_counter, generic_string, ";", CompareMethod.Text)
             game_type = Mid(generic_string, generic_counter, begin_string - generic_counter)
             If game_type <> "game_type" Then
-                If league_field = value1 Then
+                If league_field = league_id Then
                     ' Only game type 0 of the chosen league counts. fbox is the first such id in
                     ' file order and lbox the last.
                     If Val(game_type) = 0 Then
@@ -742,7 +742,7 @@ Public Class frmMain
 
         ' There is one log per league; for example, league 3 uses 3hrdatabase.txt in the box score
         ' folder.
-        hrdatabase = value1 & "hrdatabase.txt"
+        hrdatabase = league_id & "hrdatabase.txt"
 
         If opendir <> "_" Then cmdUpdate.Enabled = True
 
