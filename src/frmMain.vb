@@ -73,9 +73,9 @@ Public Class frmMain
             team_abbrev_home = Mid(dte, generic_counter, endstring - generic_counter)
             generic_string = "style=""width:140px"">"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
-            ' 20 is the length of the width:140px marker, so the counter lands on the first
-            ' character of the team name.
-            generic_counter = endstring + 20
+            ' The counter lands past the width:140px marker, on the first character of the
+            ' team name.
+            generic_counter = endstring + Len(generic_string)
             generic_string = "</td>"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
             team_name_away = Mid(dte, generic_counter, endstring - generic_counter)
@@ -121,7 +121,7 @@ Public Class frmMain
 
             generic_string = "style=""width:140px"">"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
-            generic_counter = endstring + 20
+            generic_counter = endstring + Len(generic_string)
             generic_string = "</td>"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
             team_name_home = Mid(dte, generic_counter, endstring - generic_counter)
@@ -197,7 +197,7 @@ Public Class frmMain
             generic_counter = begin_string
             generic_string = "style=""width:140px"">"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
-            generic_counter = endstring + 20
+            generic_counter = endstring + Len(generic_string)
             generic_string = "</td>"
             endstring = InStr(generic_counter, dte, generic_string, CompareMethod.Text)
             team_name_home = Mid(dte, generic_counter, endstring - generic_counter)
@@ -268,8 +268,8 @@ Public Class frmMain
                     generic_string = "player_"
                     endstring = InStr(generic_counter, entire_list, generic_string, CompareMethod.Text)
                     If endstring = 0 Then Exit Do
-                    ' 7 is the length of "player_". The batter number runs from here to ".html".
-                    generic_counter = endstring + 7
+                    ' The batter number runs from past "player_" to ".html".
+                    generic_counter = endstring + Len(generic_string)
                     generic_string = ".html"
                     endstring = InStr(generic_counter, entire_list, generic_string, CompareMethod.Text)
                     batter_number = Mid(entire_list, generic_counter, endstring - generic_counter)
@@ -340,7 +340,7 @@ Public Class frmMain
                         If endstring = 0 Then
                             Exit Do
                         End If
-                        generic_counter = endstring + 3
+                        generic_counter = endstring + Len(generic_string)
                         generic_string = ","
                         endstring = InStr(generic_counter, section, generic_string, CompareMethod.Text)
                         ' The pitcher is matched by name, not number, against the second field of
