@@ -32,9 +32,9 @@ Public Class frmReports
         ' players.csv is split on ";" by hand, and quotes are simply stripped from the name
         ' fields.
         FileOpen(1, openexport & "players.csv", OpenMode.Input)
-        Dim num As String, one As String, two As String
+        Dim num As String, fname As String, lname As String
 
-        Dim temp As Object
+        Dim stadium As String
         cnt = 1
         Do While Not EOF(1)
             dte = LineInput(1)
@@ -49,16 +49,16 @@ Public Class frmReports
             If Val(num) <> 0.0 Then
                 cnt = endstring + 1
                 endstring = InStr(cnt, dte, ";", CompareMethod.Text)
-                one = Replace(Mid(dte, cnt, endstring - cnt), """", "")
+                fname = Replace(Mid(dte, cnt, endstring - cnt), """", "")
                 cnt = endstring + 1
                 endstring = InStr(cnt, dte, ";", CompareMethod.Text)
-                two = Replace(Mid(dte, cnt, endstring - cnt), """", "")
+                lname = Replace(Mid(dte, cnt, endstring - cnt), """", "")
 
 
                 ' Val rewrites the id as a number, and cmdPlayerGenerate compares the text after
                 ' the comma with the raw hitter-id field as strings. Both must render alike: a
                 ' field "0012" would show here as 12 and no longer match.
-                cmbPlayers.Items.Add(one & " " & two & ", " & Val(num))
+                cmbPlayers.Items.Add(fname & " " & lname & ", " & Val(num))
             End If
             ' cnt is the read position inside the line and restarts at 1 for each line.
             cnt = 1
@@ -82,7 +82,7 @@ Public Class frmReports
             Input(1, loser)
             Input(1, finish)
             Input(1, pct)
-            Input(1, temp)
+            Input(1, stadium)
 
             ' The other handlers compare the year text with the last four characters of each
             ' home-run date, so the year must be four digits.
@@ -1219,7 +1219,6 @@ Public Class frmReports
         Dim hopenfor As String, hBG As String, lastdate As String
         Dim hfilename As String
         Dim play As String
-        Dim team As String
         Dim cnt As Integer
         Dim fname As String, lname As String, num As String, throws As String, ing As String
         Dim recid As String, hitterteam As String, venue As String, datepassed As String, inning As String, stadium As String
@@ -1497,7 +1496,6 @@ Public Class frmReports
             ' number.
             FileClose(1)
             If Val(idplayer) > 0.0 Then
-                team = play
                 hfilename = "home_run_log_" & idplayer & ".html"
                 ' The page is written before it is known whether it is kept; see the Kill below.
                 outFile = My.Computer.FileSystem.OpenTextFileWriter(openexport & hfilename, False)
@@ -1505,7 +1503,7 @@ Public Class frmReports
                     .Write("<html>" & vbCrLf)
                     .Write("<head>" & vbCrLf)
                     .Write("<meta http-equiv=""Content-Type"" content=""text/html; charset=windows-1252"">" & vbCrLf)
-                    .Write("<title>" & team & " Home Run Log</title>" & vbCrLf)
+                    .Write("<title>" & play & " Home Run Log</title>" & vbCrLf)
                     .Write("<link rel=""stylesheet"" type=""text/css"" href=""../news/html/styles.css"">" & vbCrLf)
                     .Write("</head>" & vbCrLf & vbCrLf)
                     .Write("<body bgcolor=""#616161"" style=""background-image:url('../news/html/images/sin_bg.jpg');"">" & vbCrLf & vbCrLf)
@@ -1520,7 +1518,7 @@ Public Class frmReports
                     .Write("</td></tr>" & vbCrLf & vbCrLf)
                     .Write("<tr><td style=""padding-top:6px;padding-left:12px;padding-bottom:12px;padding-right:12px;"">" & vbCrLf)
                     .Write("<table cellspacing=""0"" cellpadding=""0"" class=""lpo"" width=""935""><tr><td class=""h4"" style=""padding-top:4px;font-size:24px;"">" & vbCrLf)
-                    .Write("" & team & " Home Run Log</td></tr>" & vbCrLf)
+                    .Write("" & play & " Home Run Log</td></tr>" & vbCrLf)
                     .Write("<tr><td style=""padding-top:12px;padding-bottom:0px;padding-left:12px;pading-right:12px;"">" & vbCrLf)
                     .Write("<table class=""lpo"" cellpacing=""0"" cellpadding=""0"" width=""911"" style=""margin-bottom:12px;"" id=""table2""><tr><td valign=""top"" width=""114"" style=""padding:12px;"">" & vbCrLf)
                     .Write("<img border=""0"" src=""../news/html/images/default_player_photo.jpg"" width=""90"" height=""135""></td><td valign=""top"" width=""683"" style=""padding-top:12px;padding-bottom:12px;"">" & vbCrLf)
