@@ -518,10 +518,8 @@ Public Class frmReports
 
         Dim hfilename As String
         Dim fname As String
-        Dim versionstring As String, versionmajor As Integer, versionminor As Integer
-        versionmajor = My.Application.Info.Version.Major
-        versionminor = My.Application.Info.Version.Minor
-        versionstring = versionmajor.ToString & "." & versionminor.ToString()
+        Dim versionstring As String
+        versionstring = My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor
 
         ' With no comma, InStr gives 0 and Mid gets length -1 and raises an error, so a real
         ' player entry must be selected.
@@ -650,7 +648,7 @@ Public Class frmReports
             .Write("<img src=""../news/html/images/si_logo_bottom.jpg"" border=""0"" width=""220"" height=""28""></td> </tr></table>" & vbCrLf)
             ' Day and month names come from the current culture.
             .Write("<table width=""800"" cellspacing=""0"" cellpadding=""0"" align=""center""><tr><td align=""center"" style=""color:#FFFFFF;""><br> " & Format(Now, "dddd, MMMM d, yyyy") & " -" & vbCrLf)
-            .Write(" " & My.Application.Info.ProductName.ToString() & " " & versionstring & "</td></tr></table>" & vbCrLf)
+            .Write(" " & My.Application.Info.ProductName & " " & versionstring & "</td></tr></table>" & vbCrLf)
             .Write("</body>" & vbCrLf & vbCrLf)
             .Write("</html>")
             .Close()
@@ -1029,10 +1027,8 @@ Public Class frmReports
         Dim finish As String, league As String, subleague As String
         Dim outFile As System.IO.StreamWriter
         Dim hteamhello As String, hfilename As String
-        Dim versionstring As String, versionmajor As Integer, versionminor As Integer
-        versionmajor = My.Application.Info.Version.Major
-        versionminor = My.Application.Info.Version.Minor
-        versionstring = versionmajor.ToString & "." & versionminor.ToString()
+        Dim versionstring As String
+        versionstring = My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor
         ' Spaces become underscores: year 2010 with teamcity "Port City Gulls" gives
         ' home_run_log_2010_Port_City_Gulls.html.
         hfilename = "home_run_log_" & teamyear & "_" & Replace(teamcity, " ", "_") & ".html"
@@ -1201,7 +1197,7 @@ Public Class frmReports
             .Write("<tr> <td background=""../news/html/images/bg_bottom.jpg"">" & vbCrLf)
             .Write("<img src=""../news/html/images/si_logo_bottom.jpg"" border=""0"" width=""220"" height=""28""></td> </tr></table>" & vbCrLf)
             .Write("<table width=""800"" cellspacing=""0"" cellpadding=""0"" align=""center""><tr><td align=""center"" style=""color:#FFFFFF;""><br> " & Format(Now, "dddd, MMMM d, yyyy") & " -" & vbCrLf)
-            .Write(" " & My.Application.Info.ProductName.ToString() & " " & versionstring & "</td></tr></table>" & vbCrLf)
+            .Write(" " & My.Application.Info.ProductName & " " & versionstring & "</td></tr></table>" & vbCrLf)
             .Write("</body>" & vbCrLf & vbCrLf)
             .Write("</html>")
             .Close()
@@ -1225,11 +1221,9 @@ Public Class frmReports
         Dim pitcher As String, pitcherteam As String, hitter As String, outs As String, menon As String
         Dim ptabv As String, pyear As String, pleague As String, psubleague As String, pcity As String, pteam As String
         Dim pwins As String, ploser As String, pfinish As String, ppct As String, pstadium As String
-        Dim versionstring As String, versionmajor As Integer, versionminor As Integer
+        Dim versionstring As String
         Dim int As Integer, pos As Integer
-        versionmajor = My.Application.Info.Version.Major
-        versionminor = My.Application.Info.Version.Minor
-        versionstring = versionmajor.ToString & "." & versionminor.ToString()
+        versionstring = My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor
         ' Same path rule as in Load.
         openexport = Strings.Left(opendir, Len(opendir) - 21) & "import_export\"
 
@@ -1816,7 +1810,7 @@ Public Class frmReports
                     .Write("<tr> <td background=""../news/html/images/bg_bottom.jpg"">" & vbCrLf)
                     .Write("<img src=""../news/html/images/si_logo_bottom.jpg"" border=""0"" width=""220"" height=""28""></td> </tr></table>" & vbCrLf)
                     .Write("<table width=""800"" cellspacing=""0"" cellpadding=""0"" align=""center""><tr><td align=""center"" style=""color:#FFFFFF;""><br> " & Format(Now, "dddd, MMMM d, yyyy") & " -" & vbCrLf)
-                    .Write(" " & My.Application.Info.ProductName.ToString() & " " & versionstring & "</td></tr></table>" & vbCrLf)
+                    .Write(" " & My.Application.Info.ProductName & " " & versionstring & "</td></tr></table>" & vbCrLf)
                     .Write("</body>" & vbCrLf & vbCrLf)
                     .Write("</html>")
                     .Close()
