@@ -1637,7 +1637,6 @@ Public Class frmReports
                                 If pyear = Strings.Right(datepassed, 4) Then ' we have the right year
                                     If ptabv = hitterteam Then 'we have the right team
                                         hitterteam = pcity
-                                        If ID = 1 Then passedID = pleague
                                         Exit Do
                                     End If
                                 End If
